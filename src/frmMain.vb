@@ -71,9 +71,9 @@ Public Class frmMain
         Dim tmpMS As Long
         tmpMS = fnElapseMS()
 
-        ' This builds h:m:s.ms from the right with no zero padding. Example: 3 723 456 ms gives
-        ' "1:2:3.456", and 5 ms gives "0:0:0.5".
-        fnElapseMSStr = "." & (tmpMS Mod 1000)
+        ' This builds h:m:s.ms from the right, the milliseconds with three digits. Example:
+        ' 3 723 456 ms gives "1:2:3.456", and 5 ms gives "0:0:0.005".
+        fnElapseMSStr = "." & (tmpMS Mod 1000).ToString("000")
         tmpMS = tmpMS \ 1000
         fnElapseMSStr = ":" & (tmpMS Mod 60) & fnElapseMSStr
         tmpMS = tmpMS \ 60
