@@ -193,6 +193,7 @@ Public Class frmMain
 
         If Not Me.InProcess Then
             fnAddSubNodes = 0
+            ASubItemsQty = 0
             Exit Function
         End If
 

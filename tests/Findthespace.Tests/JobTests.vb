@@ -41,6 +41,13 @@ Public Class JobTests
         Return ANodes.Cast(Of TreeNode).Sum(Function(n) 1 + fnCountNodes(n.Nodes))
     End Function
 
+    Private Sub sbAssertCounts(ByVal ANodes As TreeNodeCollection)
+        For Each tmpNode As TreeNode In ANodes.Cast(Of TreeNode).Where(Function(n) n.Text.Contains(" : "))
+            Assert.Contains("[" & fnLngToStr(fnCountNodes(tmpNode.Nodes)) & " : ", tmpNode.Text)
+            sbAssertCounts(tmpNode.Nodes)
+        Next
+    End Sub
+
     Private Function fnExplorerLog(ByVal ALines As Integer) As String()
         Dim tmpUntil = Now.AddSeconds(10)
         Do While Now < tmpUntil AndAlso (Not File.Exists(FLog) OrElse File.ReadAllLines(FLog).Length < ALines)
@@ -89,6 +96,7 @@ Public Class JobTests
     Public Sub StopScan()
         For tmpI = 1 To 400
             Directory.CreateDirectory(Path.Combine(FRoot, "many", "d" & tmpI))
+            File.WriteAllText(Path.Combine(FRoot, "many", "d" & tmpI, "e.txt"), "1")
         Next
         Dim tmpTimer As New Timer With {.Interval = 10}
         Timers.Add(tmpTimer)
@@ -102,7 +110,9 @@ Public Class JobTests
         tmpTimer.Start()
         sbAddAndScan()
         Assert.False(tmpTimer.Enabled)
-        Assert.InRange(fnCountNodes(fnRootNode.Nodes), 0, 404)
+        Assert.InRange(fnCountNodes(fnRootNode.Nodes), 0, 804)
+        ' Each folder counts the items under it; one the stop left unscanned counts 0.
+        sbAssertCounts(FForm.trvFS.Nodes)
         Assert.True(FForm.tsbFill.Enabled)
         Assert.False(FForm.tsbStop.Enabled)
     End Sub
