@@ -22,12 +22,22 @@ Public Class JobTests
         Directory.Delete(Path.GetDirectoryName(FRoot), True)
     End Sub
 
-    Private Sub sbAddAndScan()
+    ' Adds FRoot through the folder dialog; AThen answers the dialogs that come after it.
+    Private Sub sbAdd(ByVal ParamArray AThen() As String)
         FForm.dlgFolderToAdd.SelectedPath = FRoot
-        sbAnswer(FForm, "OK", "Yes")
+        sbAnswer(FForm, {"OK"}.Concat(AThen).ToArray)
         FForm.tsbAddSrc.PerformClick()
+    End Sub
+
+    Private Sub sbAddAndScan()
+        sbAdd("Yes")
         FForm.tsbFill.PerformClick()
     End Sub
+
+    ' The list's item names, in the list's order.
+    Private Function fnNames() As String()
+        Return FForm.lsvSelDir.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(3).Text).ToArray
+    End Function
 
     Private Function fnRootNode() As TreeNode
         Return FForm.trvFS.Nodes(0)
@@ -66,9 +76,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub AddFolder()
-        FForm.dlgFolderToAdd.SelectedPath = FRoot
-        sbAnswer(FForm, "OK")
-        FForm.tsbAddSrc.PerformClick()
+        sbAdd()
         Assert.Equal(FRoot, fnRootNode.Text)
         Assert.Equal(Drawing.Color.DarkRed, fnRootNode.ForeColor)
         Assert.Empty(fnRootNode.Nodes)
@@ -76,9 +84,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub Scan()
-        FForm.dlgFolderToAdd.SelectedPath = FRoot
-        sbAnswer(FForm, "OK", "No")
-        FForm.tsbAddSrc.PerformClick()
+        sbAdd("No")
         FForm.tsbFill.PerformClick()
         Assert.Equal(FRoot, fnRootNode.Text)
         Assert.Empty(fnRootNode.Nodes)
@@ -166,12 +172,11 @@ Public Class JobTests
     Public Sub Sort()
         sbAddAndScan()
         FForm.trvFS.SelectedNode = fnRootNode()
-        Dim tmpNames = Function() FForm.lsvSelDir.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(3).Text).ToArray
         sbRaise(FForm.lsvSelDir, "OnColumnClick", New ColumnClickEventArgs(2))
-        Assert.Equal({"a.txt", "sub"}, tmpNames())
+        Assert.Equal({"a.txt", "sub"}, fnNames())
         Assert.Equal(0, FForm.lsvSelDir.Columns(2).ImageIndex)
         sbRaise(FForm.lsvSelDir, "OnColumnClick", New ColumnClickEventArgs(2))
-        Assert.Equal({"sub", "a.txt"}, tmpNames())
+        Assert.Equal({"sub", "a.txt"}, fnNames())
         Assert.Equal(1, FForm.lsvSelDir.Columns(2).ImageIndex)
         sbRaise(FForm.lsvSelDir, "OnColumnClick", New ColumnClickEventArgs(2))
         Assert.Null(FForm.lsvSelDir.ListViewItemSorter)
@@ -219,7 +224,7 @@ Public Class JobTests
         sbSelectRow("sub")
         FForm.mniSelectTreeElem.PerformClick()
         Assert.Equal("sub [2 : 12 Б]", FForm.trvFS.SelectedNode.Text)
-        Assert.Equal({"b.txt", "c.txt"}, FForm.lsvSelDir.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(3).Text).OrderBy(Function(n) n))
+        Assert.Equal({"b.txt", "c.txt"}, fnNames.OrderBy(Function(n) n))
 
         FForm.trvFS.SelectedNode = fnRootNode()
         sbSelectRow("a.txt")
@@ -252,9 +257,7 @@ Public Class JobTests
     ' A folder that can't be listed is counted and shows empty.
     <Fact>
     Public Sub ScanOfMissingFolder()
-        FForm.dlgFolderToAdd.SelectedPath = FRoot
-        sbAnswer(FForm, "OK")
-        FForm.tsbAddSrc.PerformClick()
+        sbAdd()
         Directory.Delete(FRoot, True)
         sbAnswer(FForm, "Yes")
         FForm.tsbFill.PerformClick()
