@@ -9,6 +9,9 @@ Public Class frmMain
     Private FFileCount As Long
     Private FSortCount As Long
     Private FIteration As Integer
+    ' True while the list is filled or sorted. Their DoEvents lets clicks through, and a click that
+    ' refilled or cleared the list then would mix two folders or break the sort, so it is refused.
+    Private FListInProcess As Boolean
     Private FElapseStart As DateTime
     Private FElapseStop As DateTime
     Private FCfgDispSizeUnit As enmSizeUnit = enmSizeUnit.szuB
@@ -261,7 +264,12 @@ Public Class frmMain
     Private Sub trvFS_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles trvFS.NodeMouseClick
     End Sub
 
+    Private Sub trvFS_BeforeSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles trvFS.BeforeSelect
+        e.Cancel = FListInProcess
+    End Sub
+
     Private Sub trvFS_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles trvFS.AfterSelect
+        FListInProcess = True
         Me.sbElapseStart()
         Me.sslCurDir.Text = "Отображение..."
         lsvSelDir.BeginUpdate()
@@ -284,6 +292,7 @@ Public Class frmMain
         lsvSelDir.EndUpdate()
         Me.sbElapseStop()
         Me.sslCurDir.Text = "Отображение. Затрачено " & Me.fnElapseMSStr
+        FListInProcess = False
 
     End Sub
 
@@ -447,6 +456,10 @@ Public Class frmMain
     Private Sub lsvSelDir_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lsvSelDir.ColumnClick
         Dim tmpSortCol As Integer = e.Column
         Dim tmpSortOrd As Integer
+        If FListInProcess Then
+            Exit Sub
+        End If
+        FListInProcess = True
         Me.sslCurDir.Text = "Сортировка..."
         Me.sbElapseStart()
         ' A click on a new column starts ascending. Clicks on the same column go 1, -1, 0, 1,
@@ -463,6 +476,7 @@ Public Class frmMain
         sbSortByCol(tmpSortCol, tmpSortOrd)
         Me.sbElapseStop()
         Me.sslCurDir.Text = "Сортировка. Затрачено " & Me.fnElapseMSStr
+        FListInProcess = False
 
     End Sub
 
@@ -538,7 +552,7 @@ Public Class frmMain
     End Sub
 
     Private Sub tsbDelAllSrc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbDelAllSrc.Click
-        If MsgBox("Очищаем информацию?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Очистить информацию") = MsgBoxResult.Yes Then
+        If Not FListInProcess AndAlso MsgBox("Очищаем информацию?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Очистить информацию") = MsgBoxResult.Yes Then
             lsvSelDir.BeginUpdate()
             trvFS.BeginUpdate()
             lsvSelDir.Items.Clear()
@@ -563,7 +577,7 @@ Public Class frmMain
         Dim tmpSubItemsQty As Long
 
 
-        If Me.InProcess Then
+        If Me.InProcess Or FListInProcess Then
             Exit Sub
         End If
 
@@ -627,6 +641,9 @@ Public Class frmMain
 
     Private Sub tsbShowAllChildren_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbShowAllChildren.Click
         Dim tmpToolB As ToolStripButton
+        If FListInProcess Then
+            Exit Sub
+        End If
         tmpToolB = TryCast(sender, ToolStripButton)
         Me.ShowAllChildren = Not Me.ShowAllChildren
         tmpToolB.Checked = Me.ShowAllChildren
@@ -690,7 +707,7 @@ Public Class frmMain
             Exit Sub
         End If
 
-        If Me.InProcess Then
+        If Me.InProcess Or FListInProcess Then
             Exit Sub
         End If
 

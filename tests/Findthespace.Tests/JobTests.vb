@@ -58,6 +58,19 @@ Public Class JobTests
         Next
     End Sub
 
+    ' FRoot/many/d1 … dN, a folder each with a 1-byte file when AWithFiles.
+    Private Sub sbMakeMany(ByVal ACount As Integer, ByVal AWithFiles As Boolean)
+        For tmpI = 1 To ACount
+            Directory.CreateDirectory(Path.Combine(FRoot, "many", "d" & tmpI))
+            If AWithFiles Then File.WriteAllText(Path.Combine(FRoot, "many", "d" & tmpI, "e.txt"), "1")
+        Next
+    End Sub
+
+    ' Runs ADo when the form next pumps its messages, as a click does while the list fills or sorts.
+    Private Sub sbLater(ByVal ADo As MethodInvoker)
+        FForm.BeginInvoke(ADo)
+    End Sub
+
     Private Function fnExplorerLog(ByVal ALines As Integer) As String()
         Dim tmpUntil = Now.AddSeconds(10)
         Do While Now < tmpUntil AndAlso (Not File.Exists(FLog) OrElse File.ReadAllLines(FLog).Length < ALines)
@@ -100,10 +113,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub StopScan()
-        For tmpI = 1 To 400
-            Directory.CreateDirectory(Path.Combine(FRoot, "many", "d" & tmpI))
-            File.WriteAllText(Path.Combine(FRoot, "many", "d" & tmpI, "e.txt"), "1")
-        Next
+        sbMakeMany(400, True)
         Dim tmpTimer As New Timer With {.Interval = 10}
         Timers.Add(tmpTimer)
         AddHandler tmpTimer.Tick,
@@ -147,6 +157,21 @@ Public Class JobTests
         Assert.Equal({FRoot & "/sub|папка|12|sub|" & FRoot, FRoot & "/a.txt|файл|3|a.txt|" & FRoot}, fnRows(FForm.lsvSelDir))
         ' The time's milliseconds have three digits: 5 ms is "0:0:0.005".
         Assert.Matches("^Отображение\. Затрачено \d+:\d+:\d+\.\d{3}$", FForm.sslCurDir.Text)
+
+        ' Another node, a scan or a switch of "Элементы" clicked while a long list fills is refused.
+        sbMakeMany(150, False)
+        sbAnswer(FForm, "Yes")
+        FForm.tsbFill.PerformClick()
+        FForm.tsbShowAllChildren.PerformClick()
+        ' The window repaints before the next click, as it does between a user's clicks.
+        Application.DoEvents()
+        sbLater(Sub() FForm.trvFS.SelectedNode = fnNode(fnRootNode.Nodes, "sub"))
+        sbAnswer(FForm, "Yes")
+        sbLater(Sub() FForm.tsbFill.PerformClick())
+        sbLater(Sub() FForm.tsbShowAllChildren.PerformClick())
+        FForm.trvFS.SelectedNode = fnRootNode()
+        Assert.Same(fnRootNode, FForm.trvFS.SelectedNode)
+        Assert.Equal(fnCountNodes(fnRootNode.Nodes), FForm.lsvSelDir.Items.Count)
     End Sub
 
     <Fact>
@@ -181,6 +206,20 @@ Public Class JobTests
         sbRaise(FForm.lsvSelDir, "OnColumnClick", New ColumnClickEventArgs(2))
         Assert.Null(FForm.lsvSelDir.ListViewItemSorter)
         Assert.Equal(-1, FForm.lsvSelDir.Columns(2).ImageIndex)
+
+        ' A header, a node or a clear clicked while a long list sorts is refused; the sort ends as begun.
+        sbMakeMany(150, False)
+        sbAnswer(FForm, "Yes")
+        FForm.tsbFill.PerformClick()
+        FForm.trvFS.SelectedNode = fnNode(fnRootNode.Nodes, "many")
+        sbLater(Sub() sbRaise(FForm.lsvSelDir, "OnColumnClick", New ColumnClickEventArgs(2)))
+        sbLater(Sub() FForm.trvFS.SelectedNode = fnRootNode())
+        sbAnswer(FForm, "Yes")
+        sbLater(Sub() FForm.tsbDelAllSrc.PerformClick())
+        sbRaise(FForm.lsvSelDir, "OnColumnClick", New ColumnClickEventArgs(3))
+        Assert.StartsWith("many", FForm.trvFS.SelectedNode.Text)
+        Assert.Equal(Enumerable.Range(1, 150).Select(Function(i) "d" & i).OrderBy(Function(n) n, StringComparer.CurrentCulture), fnNames())
+        Assert.Equal(0, FForm.lsvSelDir.Columns(3).ImageIndex)
     End Sub
 
     <Fact>
