@@ -697,6 +697,7 @@ Public Class frmMain
 
     Private Sub mniFillSelected_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mniFillSelected.Click
         Dim tmpNode As TreeNode
+        Dim tmpParent As TreeNode
         Dim tmpSubDirInfo As IO.DirectoryInfo
         Dim tmpFSInfo As CFSElementInfo
         Dim tmpSubDirSize As Long
@@ -739,6 +740,14 @@ Public Class frmMain
             tmpFSInfo.Name = tmpSubDirInfo.Name
 
             tmpSubDirSize = fnAddSubNodes(tmpNode, tmpSubItemsQty)
+            ' Each folder above takes the change from this folder's last scan into its totals.
+            tmpParent = tmpNode.Parent
+            Do While Not tmpParent Is Nothing
+                CType(tmpParent.Tag, CFSElementInfo).Size += tmpSubDirSize - tmpFSInfo.Size
+                CType(tmpParent.Tag, CFSElementInfo).SubItemsQty += tmpSubItemsQty - tmpFSInfo.SubItemsQty
+                sbNodeReText(tmpParent)
+                tmpParent = tmpParent.Parent
+            Loop
             tmpFSInfo.Scanned = True
             tmpFSInfo.Size = tmpSubDirSize
             tmpFSInfo.SubItemsQty = tmpSubItemsQty
