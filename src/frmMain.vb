@@ -409,7 +409,7 @@ Public Class frmMain
     End Class
 
     Private Sub sbSortByCol(ByVal AColumnNum As Integer, ByVal ASortOrder As Integer)
-        Dim tmpCount As Integer
+        Dim tmpImageIndex As Integer
         FSortCount = 0
 
         spbCurProc.Style = ProgressBarStyle.Marquee
@@ -428,18 +428,18 @@ Public Class frmMain
         ' descending with image 1 ("Down"), and 0 clears sorting and the image.
         Select Case System.Math.Sign(FSortOrd)
             Case 1
-                tmpCount = 0
+                tmpImageIndex = 0
                 FSortColumn = AColumnNum
             Case -1
-                tmpCount = 1
+                tmpImageIndex = 1
                 FSortColumn = AColumnNum
             Case Else
-                tmpCount = -1
+                tmpImageIndex = -1
                 FSortColumn = -1
         End Select
 
         If FSortColumn >= 0 Then
-            lsvSelDir.Columns(FSortColumn).ImageIndex = tmpCount
+            lsvSelDir.Columns(FSortColumn).ImageIndex = tmpImageIndex
             ' Assigning a sorter makes the ListView sort at once, and it keeps sorting later
             ' inserts while it is set.
             lsvSelDir.ListViewItemSorter = New CSorter
